@@ -1,0 +1,24 @@
+'------------------------------------------------------------------------------
+' The application framework that MyType WindowsForms provides: it starts the program with
+' frmMain as its main form and ends it when frmMain closes.
+'------------------------------------------------------------------------------
+
+
+Namespace My
+
+    Partial Friend Class MyApplication
+
+        <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
+        Public Sub New()
+            MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+            Me.IsSingleInstance = False
+            Me.EnableVisualStyles = True
+            Me.ShutDownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+        End Sub
+
+        <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.LEDcontroller.frmMain
+        End Sub
+    End Class
+End Namespace
