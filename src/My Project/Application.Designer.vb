@@ -3,7 +3,6 @@
 ' frmMain as its main form and ends it when frmMain closes.
 '------------------------------------------------------------------------------
 
-
 Namespace My
 
     Partial Friend Class MyApplication
