@@ -50,9 +50,13 @@ Public Class RuleTests
         Click(Main.cmdAdd1, Rule(11))
         Assert.Equal("", Main.dbGrid1.Rows(1).Cells(1).Value)
 
+        ' Nor does one picked after an event that asked, in the same dialog.
+        Click(Main.cmdAdd1, Sub(dialog) CType(dialog, frmEventSwitch).cmbEvent.SelectedIndex = 5, Typed("C"), Typed("500"), Rule(0))
+        Assert.Equal(New Object() {"Power On", "", False, Nothing}, Cells(Main.dbGrid1, 2))
+
         Click(Main.cmdAdd1, Rule(5), Typed("D"), Typed(Nothing))
         Click(Main.cmdAdd1, Rule(7), Typed(Nothing))
-        Assert.Equal(2, Main.dbGrid1.RowCount)
+        Assert.Equal(3, Main.dbGrid1.RowCount)
         Assert.False(My.MyProject.Forms.frmEventSwitch.Visible)
     End Sub
 

@@ -12,11 +12,12 @@ Public Class TvServerConnectionTests
         server.CardList.Add(New Card With {.Id = 2, .Scanning = True})
         server.CardList.Add(New Card With {.Id = 3, .GrabbingEpg = True})
         server.CardList.Add(New Card With {.Id = 5, .Enabled = False})
+        server.CardList.Add(New Card With {.Id = 6, .User = New User()})
         RemoteControl.AddServer("localhost", server)
 
         Dim connection As New TvServerConnection("localhost")
-        Assert.Equal(6, connection.Cards)
-        Assert.Equal({4, 7, 9, 2, 3, 5}, connection.CardIDs)
+        Assert.Equal(7, connection.Cards)
+        Assert.Equal({4, 7, 9, 2, 3, 5, 6}, connection.CardIDs)
 
         Dim found As New List(Of String)
         For Each id As Integer In connection.CardIDs
@@ -24,7 +25,7 @@ Public Class TvServerConnectionTests
             connection.GetCardStatus(id, status, details)
             found.Add(status & ":" & details)
         Next
-        Assert.Equal({"Recording:news.ts", "Timeshifting:live.tsbuffer", "Idle:", "Scanning:", "Grabbing EPG:", "Disabled:"}, found)
+        Assert.Equal({"Recording:news.ts", "Timeshifting:live.tsbuffer", "Idle:", "Scanning:", "Grabbing EPG:", "Disabled:", "In use:"}, found)
     End Sub
 
     <Fact>

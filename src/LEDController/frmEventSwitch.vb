@@ -107,6 +107,8 @@ Public Class frmEventSwitch
     End Sub
 
     Private Sub cmbEvent_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbEvent.SelectedIndexChanged
+        ' Each pick starts without details, so no earlier pick's answers stay with this event.
+        EventSettings = ""
         If cmbEvent.Text <> "" Then
             ' These index tests follow the item order in the designer list. Reordering or
             ' inserting items there shifts every check below. Indices 1 to 4 are the server states

@@ -123,6 +123,7 @@ Public Class TvServerConnection
           details = RemoteControl.Instance.TimeShiftFileName(User)
           Exit Sub
         End If
+        status = "In use"
       Else
         status = "Idle"
       End If
