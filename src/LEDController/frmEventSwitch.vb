@@ -8,13 +8,8 @@ Public Class frmEventSwitch
     Dim EventSettings As String = ""
 
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
-        Dim sMessage As String = ""
         If cmbEvent.SelectedItem = Nothing Then
-            sMessage = "Select an event!"
-        End If
-
-        If cmbEvent.SelectedItem = Nothing Then
-            MessageBox.Show(sMessage, My.Application.Info.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show("Select an event!", My.Application.Info.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Else
 
             ' Each of the three tabs has its own grid and buttons. A tab index past 2 adds
